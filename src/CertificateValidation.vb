@@ -1,0 +1,42 @@
+Imports System.Security.Cryptography.X509Certificates
+Imports System.Net.Security
+Imports FtpExport.FtpExport
+
+Public Module CertificateValidation
+
+#Region "Private Members"
+    Private _selectedService As New FtpSite
+#End Region
+
+#Region "Initialization"
+#End Region
+
+#Region "Public Properties"
+    Public WriteOnly Property SelectedService() As FtpSite
+        Set(ByVal value As FtpSite)
+            _selectedService = value
+        End Set
+    End Property
+#End Region
+
+#Region "Public Methods"
+    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
+        Dim allow As Boolean = False
+        If _selectedService.AllowInsecureCertificates Then
+            If _selectedService.AllowableCertificates.AllowAllInsecureCertificates Then
+                allow = True
+            Else
+                For Each cert As String In _selectedService.AllowableCertificates.CertificateList
+                    If certification.Subject.ToUpper.Contains(cert.ToUpper) Then
+                        allow = True
+                        Exit For
+                    End If
+                Next
+            End If
+        End If
+        Return allow
+    End Function
+
+#End Region
+
+End Module

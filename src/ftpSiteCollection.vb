@@ -1,0 +1,74 @@
+<Serializable()> _
+Public Class FtpSiteCollection
+    Inherits CollectionBase
+
+    Public Function Contains(ByVal item As String) As Boolean
+        Dim bFound As Boolean = False
+
+        For Each ftpSite As FtpSite In List
+            If ftpSite.Name.ToUpper() = item.ToUpper() Then
+                bFound = True
+                Exit For
+            End If
+        Next
+        Return bFound
+    End Function
+
+    Public Sub Add(ByVal service As FtpSite)
+        List.Add(service)
+    End Sub
+
+
+    Public Overloads Sub Remove(ByVal name As String)
+
+        For Each ftpSite As FtpSite In List
+            If ftpSite.Name = name Then
+                List.Remove(ftpSite)
+                Exit Sub
+            End If
+        Next
+
+    End Sub
+
+    Public Overloads Sub Remove(ByVal service As FtpSite)
+
+        For Each ftpSite As FtpSite In List
+            If ftpSite.Name = service.Name Then
+                List.Remove(ftpSite)
+                Exit Sub
+            End If
+        Next
+
+    End Sub
+
+
+    Public Overloads Sub Remove(ByVal index As Integer)
+
+        If index >= 0 And index < List.Count Then
+            List.RemoveAt(index)
+        End If
+
+    End Sub
+
+    Default Public ReadOnly Property Item(ByVal index As Integer) As FtpSite
+        Get
+            Return DirectCast(List(index), FtpSite)
+        End Get
+    End Property
+
+    Default Public ReadOnly Property Item(ByVal name As String) As FtpSite
+        Get
+            Dim ftpSite As FtpSite = Nothing
+
+            For Each site As FtpSite In List
+                If site.Name = name Then
+                    ftpSite = site
+                    Exit For
+                End If
+            Next
+
+            Return ftpSite
+        End Get
+
+    End Property
+End Class
