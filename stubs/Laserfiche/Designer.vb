@@ -227,11 +227,11 @@ Namespace Laserfiche.Custom.Activities.Design
     <AttributeUsage(AttributeTargets.Class)> _
     Public Class ActivityImageAttribute
         Inherits Attribute
-        Public Sub New(ByVal path As String, ByVal isIcon As Boolean)
-            Me.Path = path
+        Public Sub New(ByVal imagePath As String, ByVal isIcon As Boolean)
+            Me.ImagePath = imagePath
             Me.IsIcon = isIcon
         End Sub
-        Public ReadOnly Property Path As String
+        Public ReadOnly Property ImagePath As String
         Public ReadOnly Property IsIcon As Boolean
     End Class
 
