@@ -64,7 +64,7 @@ Public Class LicenseDialog
             If (LfMessageBox.Show("Do you want to apply the new license code over the current code?  Once applied this action cannot be undone.", "Apply New License Code", LfMessageBoxConfiguration.YesNo) = Windows.Forms.DialogResult.Yes) Then
                 ' CodeBase is a URI, so it is converted to a path; the license file is always
                 ' written beside the executing assembly.
-                Dim file_path As String = Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().CodeBase).AbsolutePath) & "\activity.license"
+                Dim file_path As String = Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath) & "\activity.license"
                 ' Storage mode and path are set before LicenseCode and Save, so the code is saved
                 ' to that file.
                 Me._license.StorageMode = LogicNP.CryptoLicensing.LicenseStorageMode.ToFile

@@ -84,17 +84,8 @@ Namespace DocumentProcessor90
             Dim codec As ImageCodecInfo = ImageCodecInfo.GetImageEncoders().First(Function(c) c.FormatID = imageFormat.Guid)
             Dim pages As List(Of Bitmap) = SelectedPages().Select(AddressOf RenderPage).ToList()
             Using stream As New MemoryStream()
-                If imageFormat.Equals(ImageFormat.Tiff) AndAlso pages.Count > 1 Then
-                    Using parameters As New EncoderParameters(1)
-                        parameters.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.MultiFrame))
-                        pages(0).Save(stream, codec, parameters)
-                        parameters.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.FrameDimensionPage))
-                        For i As Integer = 1 To pages.Count - 1
-                            pages(0).SaveAdd(pages(i), parameters)
-                        Next
-                        parameters.Param(0) = New EncoderParameter(Encoder.SaveFlag, CLng(EncoderValue.Flush))
-                        pages(0).SaveAdd(parameters)
-                    End Using
+                If imageFormat.Equals(ImageFormat.Tiff) Then
+                    WriteTiff(pages, stream)
                 Else
                     pages(0).Save(stream, codec, Nothing)
                 End If
@@ -102,6 +93,48 @@ Namespace DocumentProcessor90
                 Return stream.ToArray()
             End Using
         End Function
+
+        ''' <summary>
+        ''' Writes a TIFF with one uncompressed 24-bit RGB frame a page, for each TIFF format: libgdiplus,
+        ''' System.Drawing under Mono, cannot add frames to a TIFF (SaveAdd is not implemented).
+        ''' </summary>
+        Private Shared Sub WriteTiff(ByVal pages As List(Of Bitmap), ByVal stream As MemoryStream)
+            Dim writer As New BinaryWriter(stream)
+            writer.Write(New Byte() {&H49, &H49, 42, 0}) ' little-endian TIFF
+            Dim nextIfdOffsetAt As Long = stream.Position
+            writer.Write(0)
+            For Each page As Bitmap In pages
+                Dim dataOffset As Integer = CInt(stream.Position)
+                Dim data As BitmapData = page.LockBits(New Rectangle(0, 0, page.Width, page.Height), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb)
+                Dim row(data.Stride - 1) As Byte
+                For y As Integer = 0 To page.Height - 1
+                    Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, row, 0, data.Stride)
+                    For x As Integer = 0 To page.Width - 1
+                        writer.Write(New Byte() {row(3 * x + 2), row(3 * x + 1), row(3 * x)}) ' BGR to RGB
+                    Next
+                Next
+                page.UnlockBits(data)
+                Dim bitsPerSampleOffset As Integer = CInt(stream.Position)
+                writer.Write(New Short() {8, 8, 8}.SelectMany(AddressOf BitConverter.GetBytes).ToArray())
+                Dim ifdOffset As Integer = CInt(stream.Position)
+                stream.Position = nextIfdOffsetAt
+                writer.Write(ifdOffset)
+                stream.Position = ifdOffset
+                ' Tag, type (3 short, 4 long), count, value or offset of the values.
+                Dim entries As Integer(,) = {{256, 4, 1, page.Width}, {257, 4, 1, page.Height}, {258, 3, 3, bitsPerSampleOffset}, _
+                    {259, 3, 1, 1}, {262, 3, 1, 2}, {273, 4, 1, dataOffset}, {277, 3, 1, 3}, {278, 4, 1, page.Height}, _
+                    {279, 4, 1, bitsPerSampleOffset - dataOffset}}
+                writer.Write(CShort(entries.GetLength(0)))
+                For i As Integer = 0 To entries.GetLength(0) - 1
+                    writer.Write(CShort(entries(i, 0)))
+                    writer.Write(CShort(entries(i, 1)))
+                    writer.Write(entries(i, 2))
+                    writer.Write(entries(i, 3))
+                Next
+                nextIfdOffsetAt = stream.Position
+                writer.Write(0)
+            Next
+        End Sub
     End Class
 
 End Namespace
