@@ -96,7 +96,7 @@ Public Class StepWindow
         Me.Text = proxyType.GetCustomAttribute(Of DisplayNameAttribute)().DisplayName
         Me.Icon = New Icon(proxyType.GetCustomAttribute(Of ActivityImageAttribute)().Path)
         Me.AutoScroll = True
-        Me.ClientSize = New Size(520, 740)
+        Me.ClientSize = New Size(520, 700)
 
         Dim layout As New FlowLayoutPanel() With {.FlowDirection = FlowDirection.TopDown, .WrapContents = False, .AutoSize = True}
         Dim properties = proxyType.GetProperties() _
