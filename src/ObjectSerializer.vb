@@ -87,7 +87,7 @@ Public NotInheritable Class ObjectSerializer
         Try
             Dim filePath As String
             If String.IsNullOrEmpty(alternateFileName) Then
-                filePath = (New Uri(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().CodeBase))).LocalPath & SerializedFileName
+                filePath = Path.GetDirectoryName((New Uri(System.Reflection.Assembly.GetExecutingAssembly().CodeBase)).LocalPath) & SerializedFileName
             Else
                 filePath = alternateFileName
             End If
@@ -109,7 +109,7 @@ Public NotInheritable Class ObjectSerializer
 
             Dim filePath As String
             If String.IsNullOrEmpty(alternateFileName) Then
-                filePath = (New Uri(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().CodeBase))).LocalPath & SerializedFileName
+                filePath = Path.GetDirectoryName((New Uri(System.Reflection.Assembly.GetExecutingAssembly().CodeBase)).LocalPath) & SerializedFileName
             Else
                 filePath = alternateFileName
             End If
@@ -137,7 +137,7 @@ Public NotInheritable Class ObjectSerializer
         Try
             Dim filePath As String
             If String.IsNullOrEmpty(alternateFileName) Then
-                filePath = (New Uri(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().CodeBase))).LocalPath & SerializedFileName
+                filePath = Path.GetDirectoryName((New Uri(System.Reflection.Assembly.GetExecutingAssembly().CodeBase)).LocalPath) & SerializedFileName
             Else
                 filePath = alternateFileName
             End If
@@ -162,7 +162,7 @@ Public NotInheritable Class ObjectSerializer
         Try
             Dim filePath As String
             If String.IsNullOrEmpty(alternateFileName) Then
-                filePath = (New Uri(Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().CodeBase))).LocalPath & SerializedFileName
+                filePath = Path.GetDirectoryName((New Uri(System.Reflection.Assembly.GetExecutingAssembly().CodeBase)).LocalPath) & SerializedFileName
             Else
                 filePath = alternateFileName
             End If
