@@ -228,7 +228,6 @@ Partial Class FtpSiteDialog
         '
         'OkButton
         '
-        Me.OkButton.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.OkButton.Location = New System.Drawing.Point(183, 465)
         Me.OkButton.Name = "OkButton"
         Me.OkButton.Size = New System.Drawing.Size(75, 23)

@@ -87,8 +87,8 @@ Public Class FtpSiteDialog
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Else
-            ' OkButton has DialogResult OK in the designer, so resetting to None keeps the dialog
-            ' open after a failed Save.
+            ' OkButton has no DialogResult in the designer (under Mono one closes a modal form even
+            ' if reset here), so a failed Save leaves the dialog open.
             Me.DialogResult = Windows.Forms.DialogResult.None
         End If
     End Sub
