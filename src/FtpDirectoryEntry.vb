@@ -35,7 +35,7 @@ Public Class FtpDirectoryEntry
         End If
 
         ' A line in neither form (such as "total 8") is kept as a file named by the whole line.
-        _filename = IIf(entry.Success, entry.Groups("name").Value.TrimStart(), ftpListing.Trim())
+        _filename = IIf(entry.Success, entry.Groups("name").Value, ftpListing.Trim())
     End Sub
 #End Region
 
