@@ -342,6 +342,7 @@ Public Class FtpSite
         Try
             response = GetStringResponse(reqFTP)
             response = response.Replace(vbCrLf, vbCr).TrimEnd(CChar(vbCr))
+            exists = String.IsNullOrEmpty(targetDirectory)
 
             For Each ftpDirectoryItem As FtpDirectoryEntry In New FtpDirectory(response, parentDirectory)
                 If ftpDirectoryItem.FileType = FtpDirectoryEntry.DirectoryEntryTypes.Folder AndAlso (String.IsNullOrEmpty(targetDirectory) Or ftpDirectoryItem.Filename.ToUpper() = targetDirectory.ToUpper()) Then
