@@ -10,7 +10,7 @@ Public Class DynamicActivityImageAttribute
     Inherits ActivityImageAttribute
 #Region "Constructor"
     Public Sub New(ByVal imageFilename As String, ByVal isIcon As Boolean)
-        MyBase.New(IO.Path.Combine(IO.Path.GetDirectoryName((New Uri(Assembly.GetExecutingAssembly().CodeBase)).LocalPath), imageFilename), isIcon)
+        MyBase.New(Path.Combine(Path.GetDirectoryName((New Uri(Assembly.GetExecutingAssembly().CodeBase)).LocalPath), imageFilename), isIcon)
     End Sub
 #End Region
 End Class

@@ -94,7 +94,7 @@ Public Class StepWindow
         _proxy = LoadStep(stepFile)
         Dim proxyType As Type = _proxy.GetType()
         Me.Text = proxyType.GetCustomAttribute(Of DisplayNameAttribute)().DisplayName
-        Me.Icon = New Icon(proxyType.GetCustomAttribute(Of ActivityImageAttribute)().Path)
+        Me.Icon = New Icon(proxyType.GetCustomAttribute(Of ActivityImageAttribute)().ImagePath)
         Me.AutoScroll = True
         Me.ClientSize = New Size(520, 700)
 

@@ -44,12 +44,12 @@ Public NotInheritable Class FtpServer
     End Sub
 
     ''' <summary>A site for this server, saved with the credentials mode when a user is given.</summary>
-    Public Function Site(Optional ByVal name As String = "Test site", Optional ByVal user As String = Nothing, Optional ByVal password As String = Nothing) As Global.FtpExport.FtpSite
-        Dim result As New Global.FtpExport.FtpSite With {.Name = name, .Host = "127.0.0.1", .Port = Port, .PassiveMode = True, .Timeout = 10000}
+    Public Function Site(Optional ByVal name As String = "Test site", Optional ByVal user As String = Nothing, Optional ByVal password As String = Nothing) As FtpExport.FtpSite
+        Dim result As New FtpExport.FtpSite With {.Name = name, .Host = "127.0.0.1", .Port = Port, .PassiveMode = True, .Timeout = 10000}
         If user IsNot Nothing Then
-            result.AuthenticationMode = Global.FtpExport.FtpSite.LoginAuthenticationMode.Credentials
-            result.UserName = Global.FtpExport.Encryption.EncryptData(user)
-            result.Password = Global.FtpExport.Encryption.EncryptData(password)
+            result.AuthenticationMode = FtpExport.FtpSite.LoginAuthenticationMode.Credentials
+            result.UserName = FtpExport.Encryption.EncryptData(user)
+            result.Password = FtpExport.Encryption.EncryptData(password)
         End If
         Return result
     End Function
