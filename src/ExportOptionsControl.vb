@@ -1,6 +1,3 @@
-Imports System.ComponentModel
-
-Imports Laserfiche.Workflow.Activities.Custom
 Imports Laserfiche.UI.EditPanel
 Imports Laserfiche.UI
 
