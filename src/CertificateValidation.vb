@@ -21,7 +21,7 @@ Public Module CertificateValidation
 
 #Region "Public Methods"
     Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
-        Dim allow As Boolean = False
+        Dim allow As Boolean = (sslPolicyErrors = SslPolicyErrors.None)
         If _selectedService.AllowInsecureCertificates Then
             If _selectedService.AllowableCertificates.AllowAllInsecureCertificates Then
                 allow = True

@@ -61,11 +61,11 @@ Public Class DestinationOptionsControl
     ''' </summary>
     Private Sub PathTextbox_Validated(sender As Object, e As EventArgs) Handles PathTextbox.Validated
 
-        If (PathTextbox.Value).ToString().Contains("/") Then
-            PathTextbox.Value = (PathTextbox.Value).ToString().Replace("/", "\")
+        If Convert.ToString(PathTextbox.Value).Contains("/") Then
+            PathTextbox.Value = Convert.ToString(PathTextbox.Value).Replace("/", "\")
         End If
 
-        If (Not (PathTextbox.Value).ToString().StartsWith("\")) Then
+        If (Not Convert.ToString(PathTextbox.Value).StartsWith("\")) Then
             PathTextbox.Value = "\" & PathTextbox.Value
         End If
 

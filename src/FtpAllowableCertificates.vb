@@ -2,7 +2,7 @@
 Public Class FtpAllowableCertificates
 
 #Region "Private Members"
-    Private _allowAll As Boolean = True
+    Private _allowAll As Boolean = False
     Private _certificateList As New List(Of String)
 #End Region
 

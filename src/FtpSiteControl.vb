@@ -91,6 +91,7 @@ Public Class FtpSiteControl
 
     Protected Sub ShowSitesDialog()
         Try
+            If _siteCollection Is Nothing Then _siteCollection = New FtpSiteCollection()
             Using dialog As New FtpSitesDialog(_selectedSite.Name, _siteCollection)
                 If (dialog.ShowDialog() = System.Windows.Forms.DialogResult.OK) Then
                     'use the selected FTP site
@@ -156,7 +157,9 @@ Public Class FtpSiteControl
         Else
             'If nothing is selected, or no item exists, 
             'draw a note in the text box that indicates selection is necessary.
-            e.Graphics.DrawString("Select an FTP site", New Font(e.Font, FontStyle.Italic), Brushes.Gray, e.Bounds)
+            Using italicFont As New Font(e.Font, FontStyle.Italic)
+                e.Graphics.DrawString("Select an FTP site", italicFont, Brushes.Gray, e.Bounds)
+            End Using
         End If
         e.DrawFocusRectangle()
     End Sub

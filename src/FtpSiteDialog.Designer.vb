@@ -174,7 +174,7 @@ Partial Class FtpSiteDialog
         'PortNumber
         '
         Me.PortNumber.Location = New System.Drawing.Point(67, 66)
-        Me.PortNumber.Maximum = New Decimal(New Integer() {10000, 0, 0, 0})
+        Me.PortNumber.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.PortNumber.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.PortNumber.Name = "PortNumber"
         Me.PortNumber.Size = New System.Drawing.Size(59, 20)

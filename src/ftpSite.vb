@@ -382,10 +382,11 @@ Public Class FtpSite
                     End Using
                 Catch ex As WebException
                     Dim response As FtpWebResponse = ex.Response
-                    If response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then 'only mask error "Requested action not taken. File unavailable (e.g., file not found, no access)."
+                    If response IsNot Nothing AndAlso response.StatusCode = FtpStatusCode.ActionNotTakenFileUnavailable Then 'only mask error "Requested action not taken. File unavailable (e.g., file not found, no access)."
                         created = False
                         Exit For
                     End If
+                    Throw
                 End Try
             End If
         Next

@@ -22,7 +22,7 @@ Public Class FtpSiteCollection
     Public Overloads Sub Remove(ByVal name As String)
 
         For Each ftpSite As FtpSite In List
-            If ftpSite.Name = name Then
+            If ftpSite.Name.ToUpper() = name.ToUpper() Then
                 List.Remove(ftpSite)
                 Exit Sub
             End If
@@ -33,7 +33,7 @@ Public Class FtpSiteCollection
     Public Overloads Sub Remove(ByVal service As FtpSite)
 
         For Each ftpSite As FtpSite In List
-            If ftpSite.Name = service.Name Then
+            If ftpSite.Name.ToUpper() = service.Name.ToUpper() Then
                 List.Remove(ftpSite)
                 Exit Sub
             End If
@@ -61,7 +61,7 @@ Public Class FtpSiteCollection
             Dim ftpSite As FtpSite = Nothing
 
             For Each site As FtpSite In List
-                If site.Name = name Then
+                If site.Name.ToUpper() = name.ToUpper() Then
                     ftpSite = site
                     Exit For
                 End If

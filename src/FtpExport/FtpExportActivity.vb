@@ -268,6 +268,7 @@ Namespace FtpExport
                     End If
 
                 Catch ex As Exception
+                    activityResults.ErrorList.Add("Error in ValidatePath function. " & ex.Message)
                     deserialized = False
                 End Try
 
@@ -313,7 +314,7 @@ Namespace FtpExport
                     destination.Filename += extension
 
                     If format = DocumentProcessor90.Document_Format.DOCUMENT_FORMAT_TEXT Then
-                        selectedSite.Upload(System.Text.Encoding.ASCII.GetBytes(docExporter.Export), destination.Fullname, activityResults)
+                        selectedSite.Upload(System.Text.Encoding.UTF8.GetBytes(docExporter.Export), destination.Fullname, activityResults)
                     Else
                         selectedSite.Upload(docExporter.Export, destination.Fullname, activityResults)
                     End If

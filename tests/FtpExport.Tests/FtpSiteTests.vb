@@ -62,6 +62,7 @@ Public Class FtpSiteTests
             silent.Port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
             listener.Stop()
             Assert.False(silent.TestConnection())
+            Assert.Throws(Of Net.WebException)(Function() silent.CreateDirectory("\a"))
             Assert.False(New FtpSite().TestConnection())
 
             Assert.Equal("FTP site 'Test site' is available.", boxes.Shown(0))
@@ -100,11 +101,12 @@ Public Class FtpSiteTests
     End Sub
 
     <Theory>
-    <InlineData(False, True, "", False)>
-    <InlineData(True, True, "", True)>
-    <InlineData(True, False, "LocalHost", True)>
-    <InlineData(True, False, "other", False)>
-    Public Sub InsecureCertificatesFollowTheSiteExceptions(ByVal allowInsecure As Boolean, ByVal allowAll As Boolean, ByVal listed As String, ByVal accepted As Boolean)
+    <InlineData(False, True, "", SslPolicyErrors.RemoteCertificateChainErrors, False)>
+    <InlineData(True, True, "", SslPolicyErrors.RemoteCertificateChainErrors, True)>
+    <InlineData(True, False, "LocalHost", SslPolicyErrors.RemoteCertificateChainErrors, True)>
+    <InlineData(True, False, "other", SslPolicyErrors.RemoteCertificateChainErrors, False)>
+    <InlineData(True, False, "other", SslPolicyErrors.None, True)>
+    Public Sub InsecureCertificatesFollowTheSiteExceptions(ByVal allowInsecure As Boolean, ByVal allowAll As Boolean, ByVal listed As String, ByVal errors As SslPolicyErrors, ByVal accepted As Boolean)
         Dim site As New FtpSite With {.AllowInsecureCertificates = allowInsecure}
         site.AllowableCertificates.AllowAllInsecureCertificates = allowAll
         site.AllowableCertificates.AddNew(listed)
@@ -118,7 +120,7 @@ Public Class FtpSiteTests
         End Using
         Dim certificate As New X509Certificate(file)
         IO.File.Delete(file)
-        Assert.Equal(accepted, CertificateValidation.AcceptAllCertifications(Nothing, certificate, Nothing, SslPolicyErrors.RemoteCertificateChainErrors))
+        Assert.Equal(accepted, CertificateValidation.AcceptAllCertifications(Nothing, certificate, Nothing, errors))
     End Sub
 
 End Class

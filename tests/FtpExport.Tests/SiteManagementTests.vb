@@ -240,6 +240,29 @@ Public Class SiteManagementTests
     End Sub
 
     <Fact>
+    Public Sub SiteNamesMatchWhateverTheirCase()
+        Dim collection As FtpSiteCollection = SaveSites(New FtpSite With {.Name = "Old", .Host = "old.test"})
+        Assert.True(collection.Contains("OLD"))
+        Assert.Equal("old.test", collection("OLD").Host)
+        collection.Remove("OLD")
+        Assert.Equal(0, collection.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SitesCanBeManagedWhenTheSiteListFileCannotBeRead()
+        File.WriteAllText(_sitesFile, "not xml")
+        Dim panel As FtpSiteControl = ShowPanel(New Global.FtpExport.FtpExport.FtpExport.FtpExportActivityProxy())
+        Dim opened As Boolean = False
+        OnDialog(Of FtpSitesDialog)(Sub() panel.EditProperty(),
+            Sub(dialog)
+                opened = Find(Of ListBox)(dialog, "SitesListBox").Items.Count = 0
+                Click(dialog, "CloseButton")
+            End Sub)
+        Assert.True(opened)
+        Assert.StartsWith("Error deserializing object from file.", _boxes.Shown.Single())
+    End Sub
+
+    <Fact>
     Public Sub SslExceptionsFromTheSiteDialogAreHandedBackOnOkOnly()
         Dim collection As FtpSiteCollection = SaveSites(New FtpSite With {.Name = "Old", .Host = "old.test", .UseSSL = True, .AllowInsecureCertificates = True})
         Dim dialog As FtpSiteDialog = Shown(New FtpSiteDialog(False, "Old", collection))
@@ -258,7 +281,7 @@ Public Class SiteManagementTests
         Dim open As Action = Sub() ClickLink(dialog, "ConfigureCertsLink_LinkClicked")
 
         OnDialog(open, edit("uiCancelButton"))
-        Assert.Equal("True:", certificates())
+        Assert.Equal("False:", certificates())
         OnDialog(open, edit("uiOkButton"))
         Assert.Equal("False:b.test", certificates())
         OnDialog(Of SslExceptionsDialog)(open,

@@ -125,7 +125,7 @@ Public Class WorkflowHostTests
             Using graphics As Graphics = Graphics.FromImage(image)
                 graphics.Clear(Color.SteelBlue)
             End Using
-            document.Pages.Add(New LFSO90Lib.LFPage With {.Image = image, .Text = "Text " & size.Width})
+            document.Pages.Add(New LFSO90Lib.LFPage With {.Image = image, .Text = "Tëxt " & size.Width})
         Next
         document.ElectFile = New LFSO90Lib.LFElectronicFile With {.Extension = "docx", .Data = {1, 2, 3}}
         Return document
@@ -181,7 +181,7 @@ Public Class WorkflowHostTests
                     Assert.Contains("/MediaBox [0 0 " & firstPage.Replace("x", " ") & "]", pdf)
                     Assert.EndsWith("%%EOF" & vbLf, pdf)
                 Case ".txt"
-                    Assert.Equal("Text 40" & vbCrLf & "Text 20", File.ReadAllText(first))
+                    Assert.Equal("Tëxt 40" & vbCrLf & "Tëxt 20", File.ReadAllText(first))
                 Case ".docx"
                     Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(first))
                 Case Else
