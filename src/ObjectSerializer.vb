@@ -42,7 +42,7 @@ Public NotInheritable Class ObjectSerializer
                 serializedString = writer.ToString()
             End Using
         Catch ex As Exception
-            LfMessageBox.Show("Error serializing object.  " & ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show("Error serializing object.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)
             serializedString = String.Empty
         End Try
 
@@ -71,7 +71,7 @@ Public NotInheritable Class ObjectSerializer
             End If
 
         Catch ex As Exception
-            LfMessageBox.Show("Error deserializing object.  " & ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show("Error deserializing object.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)
         End Try
 
         Return deserializedObj
@@ -99,7 +99,7 @@ Public NotInheritable Class ObjectSerializer
                 fileWriter.ToString()
             End Using
         Catch ex As Exception
-            LfMessageBox.Show("Error serializing object to file.  " & ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show("Error serializing object to file.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)
         End Try
     End Sub 'WriteToFile
 
@@ -118,7 +118,7 @@ Public NotInheritable Class ObjectSerializer
                 fileWriter.Write(encryptedData, 0, encryptedData.Length)
             End Using
         Catch ex As Exception
-            LfMessageBox.Show("Error serializing object to encrypted file.  " & ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show("Error serializing object to encrypted file.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)
         End Try
     End Sub
 #End Region
@@ -150,7 +150,7 @@ Public NotInheritable Class ObjectSerializer
                 End Using
             End If
         Catch ex As Exception
-            LfMessageBox.Show("Error deserializing object from file.  " & ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show("Error deserializing object from file.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)
             deserializedObj = Nothing
         End Try
 
@@ -177,7 +177,7 @@ Public NotInheritable Class ObjectSerializer
                 End Using
             End If
         Catch ex As Exception
-            LfMessageBox.Show("Error deserializing object from encrypted file.  " & ex.Message, "Error", CType(3, LfMessageBoxConfiguration))
+            LfMessageBox.Show("Error deserializing object from encrypted file.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)
             deserializedObj = Nothing
         End Try
 
