@@ -27,7 +27,6 @@ Public Class DestinationOptionsControl
     Protected Overloads ReadOnly Property SelectedSite() As FtpSite
         Get
             Dim siteSerialize As String = CStr(CType(Context.Instance, Global.FtpExport.FtpExport.FtpExport.FtpExportActivityProxy).FtpSite)
-            ObjectSerializer.Deserialize(Of FtpSite)(siteSerialize)
             Return ObjectSerializer.Deserialize(Of FtpSite)(siteSerialize)
         End Get
     End Property

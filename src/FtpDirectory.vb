@@ -12,7 +12,7 @@ Public Class FtpDirectory
 
     Public Sub New(ByVal ftpResponse As String, ByVal path As String)
 
-        Dim dirEntries As String() = ftpResponse.Replace(Chr(10), "").Split(Convert.ToChar(Chr(13)))
+        Dim dirEntries As String() = ftpResponse.Replace(Chr(10), "").Split(Chr(13))
 
         For Each dirEntry As String In dirEntries
             If dirEntry <> String.Empty Then

@@ -83,7 +83,6 @@ Public NotInheritable Class ObjectSerializer
     '* This section contains methods that will serialize and write an object to a file
     '*************************************************************************************
     Public Shared Sub WriteToFile(ByVal objectToSerialize As Object, Optional ByVal alternateFileName As String = "")
-        Dim serializedString As String = String.Empty
         Try
             Dim filePath As String
             If String.IsNullOrEmpty(alternateFileName) Then
@@ -96,7 +95,6 @@ Public NotInheritable Class ObjectSerializer
             Using fileWriter As New FileStream(filePath, FileMode.Create, FileAccess.Write)
                 Dim x As New XmlSerializer(objectToSerialize.GetType())
                 x.Serialize(fileWriter, objectToSerialize)
-                fileWriter.ToString()
             End Using
         Catch ex As Exception
             LfMessageBox.Show("Error serializing object to file.  " & ex.Message, "Error", LfMessageBoxConfiguration.Error)

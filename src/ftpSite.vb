@@ -221,8 +221,7 @@ Public Class FtpSite
 
                 Dim reqFTP As System.Net.FtpWebRequest = GetRequest("")
                 reqFTP.Method = WebRequestMethods.Ftp.ListDirectory
-                Dim response As String
-                response = GetStringResponse(reqFTP)
+                GetStringResponse(reqFTP)
                 LfMessageBox.Show("FTP site '" & _name & "' is available.", "Success", LfMessageBoxConfiguration.OK)
                 success = True
             End If
@@ -458,7 +457,6 @@ Public Class FtpSite
 
         'Get the result, streamed into a string
         Using response As FtpWebResponse = DirectCast(request.GetResponse(), FtpWebResponse)
-            Dim size As Long = response.ContentLength
             Using responseStream As Stream = response.GetResponseStream()
                 Using sr As New StreamReader(responseStream)
                     contents = sr.ReadToEnd()
