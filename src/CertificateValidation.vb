@@ -5,16 +5,16 @@ Imports FtpExport.FtpExport
 Public Module CertificateValidation
 
 #Region "Private Members"
-    Private _selectedService As New FtpSite
+    Private _selectedSite As New FtpSite
 #End Region
 
 #Region "Initialization"
 #End Region
 
 #Region "Public Properties"
-    Public WriteOnly Property SelectedService() As FtpSite
+    Public WriteOnly Property SelectedSite() As FtpSite
         Set(ByVal value As FtpSite)
-            _selectedService = value
+            _selectedSite = value
         End Set
     End Property
 #End Region
@@ -22,11 +22,11 @@ Public Module CertificateValidation
 #Region "Public Methods"
     Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
         Dim allow As Boolean = (sslPolicyErrors = SslPolicyErrors.None)
-        If _selectedService.AllowInsecureCertificates Then
-            If _selectedService.AllowableCertificates.AllowAllInsecureCertificates Then
+        If _selectedSite.AllowInsecureCertificates Then
+            If _selectedSite.AllowableCertificates.AllowAllInsecureCertificates Then
                 allow = True
             Else
-                For Each cert As String In _selectedService.AllowableCertificates.CertificateList
+                For Each cert As String In _selectedSite.AllowableCertificates.CertificateList
                     If certification.Subject.ToUpper.Contains(cert.ToUpper) Then
                         allow = True
                         Exit For

@@ -7,14 +7,14 @@ Public Class FtpBrowserDialog
     Private _isReady As Boolean = False
     Public IsSiteAvailable As Boolean = False
 
-    Public Sub New(ByVal s As FtpSite, ByVal d As FtpDestination)
+    Public Sub New(ByVal site As FtpSite, ByVal destination As FtpDestination)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        _selectedSite = s
-        _destination = d
+        _selectedSite = site
+        _destination = destination
         Cursor.Current = Cursors.WaitCursor
         Dim directoryList As FtpDirectory = Nothing
 
@@ -76,7 +76,7 @@ Public Class FtpBrowserDialog
         End Try
     End Sub
 
-    Private Sub uiTreeView_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles SiteTreeView.AfterSelect
+    Private Sub SiteTreeView_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles SiteTreeView.AfterSelect
         Dim path As String = e.Node.FullPath
 
         If path.Contains("\") Then

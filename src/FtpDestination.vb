@@ -1,10 +1,9 @@
-Imports ProjectConstants = FtpExport.ProjectEnums
 Public Class FtpDestination
 
 #Region "Private Members"
     Private _ftpFolder As String = String.Empty
     Private _fileName As String = String.Empty
-    Private _pathOptions As ProjectConstants.PathOptionsEnum
+    Private _pathOptions As ProjectEnums.PathOptionsEnum
 #End Region
 
 #Region "Initialization"
@@ -43,11 +42,11 @@ Public Class FtpDestination
         End Get
     End Property
 
-    Public Property PathOptions As ProjectConstants.PathOptionsEnum
+    Public Property PathOptions As ProjectEnums.PathOptionsEnum
         Get
             Return _pathOptions
         End Get
-        Set(ByVal value As ProjectConstants.PathOptionsEnum)
+        Set(ByVal value As ProjectEnums.PathOptionsEnum)
             _pathOptions = value
         End Set
     End Property

@@ -33,7 +33,7 @@ Partial Class FtpSiteControl
         Me.RefreshButton = New System.Windows.Forms.Button()
         Me.TestLinkLabel = New System.Windows.Forms.LinkLabel()
         Me.UserNameLabel = New System.Windows.Forms.Label()
-        Me.Label5 = New System.Windows.Forms.Label()
+        Me.UserNameCaptionLabel = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
         'SiteComboBox
@@ -141,21 +141,21 @@ Partial Class FtpSiteControl
         Me.UserNameLabel.TabIndex = 26
         Me.UserNameLabel.Text = "<Not specified>"
         '
-        'Label5
+        'UserNameCaptionLabel
         '
-        Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(0, 72)
-        Me.Label5.Name = "Label5"
-        Me.Label5.Size = New System.Drawing.Size(61, 13)
-        Me.Label5.TabIndex = 25
-        Me.Label5.Text = "User name:"
+        Me.UserNameCaptionLabel.AutoSize = True
+        Me.UserNameCaptionLabel.Location = New System.Drawing.Point(0, 72)
+        Me.UserNameCaptionLabel.Name = "UserNameCaptionLabel"
+        Me.UserNameCaptionLabel.Size = New System.Drawing.Size(61, 13)
+        Me.UserNameCaptionLabel.TabIndex = 25
+        Me.UserNameCaptionLabel.Text = "User name:"
         '
         'FtpSiteControl
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.UserNameLabel)
-        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.UserNameCaptionLabel)
         Me.Controls.Add(Me.TestLinkLabel)
         Me.Controls.Add(Me.RefreshButton)
         Me.Controls.Add(Me.UseSslLabel)
@@ -181,6 +181,6 @@ Partial Class FtpSiteControl
     Friend WithEvents RefreshButton As System.Windows.Forms.Button
     Friend WithEvents TestLinkLabel As System.Windows.Forms.LinkLabel
     Friend WithEvents UserNameLabel As System.Windows.Forms.Label
-    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents UserNameCaptionLabel As System.Windows.Forms.Label
 
 End Class

@@ -48,7 +48,7 @@ Public Class FtpSiteControl
                 _selectedSite = ObjectSerializer.Deserialize(Of FtpSite)(Me.Value)
                 _availableForEdit = False
 
-                'Populate the service drop down list
+                'Populate the site drop down list
                 With Me.SiteComboBox.Items
                     .Clear()
                     If Not (IsNothing(_siteCollection)) Then
@@ -60,7 +60,7 @@ Public Class FtpSiteControl
                     ' tested in the selection handler.
                     .Add("Manage FTP sites...")
 
-                    'set/check the selected service
+                    'set/check the selected site
                     If Me.SiteComboBox.Items.Contains(_selectedSite.Name) Then
                         ' Setting the selection raises SelectedValueChanged, which fills the
                         ' detail labels and saves the value.
@@ -70,7 +70,7 @@ Public Class FtpSiteControl
                         AuthenticationLabel.Text = "<Not specified>"
                         UseSslLabel.Text = "<Not specified>"
                         UserNameLabel.Visible = False
-                        Label5.Visible = False
+                        UserNameCaptionLabel.Visible = False
 
                     End If
                 End With
@@ -112,7 +112,7 @@ Public Class FtpSiteControl
         End Try
     End Sub
 
-    Private Sub ServiceComboBox_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SiteComboBox.SelectedValueChanged
+    Private Sub SiteComboBox_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SiteComboBox.SelectedValueChanged
         ' The manage entry is not a site name, so it must not reach the collection lookup below.
         If (SiteComboBox.SelectedItem = "Manage FTP sites...") Then
             Me.EditProperty()
@@ -128,7 +128,7 @@ Public Class FtpSiteControl
         ' user name.
         UserNameLabel.Text = IIf(_selectedSite.AuthenticationMode = FtpSite.LoginAuthenticationMode.DefaultMode, "", Encryption.DecryptData(_selectedSite.UserName))
         UserNameLabel.Visible = (_selectedSite.AuthenticationMode = FtpSite.LoginAuthenticationMode.Credentials)
-        Label5.Visible = (_selectedSite.AuthenticationMode = FtpSite.LoginAuthenticationMode.Credentials)
+        UserNameCaptionLabel.Visible = (_selectedSite.AuthenticationMode = FtpSite.LoginAuthenticationMode.Credentials)
         ' Every change of selection is written straight back to Value.
         SaveValue()
 

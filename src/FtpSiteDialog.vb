@@ -44,7 +44,7 @@ Public Class FtpSiteDialog
 
 #Region " Form Handlers "
 
-    Private Sub ServiceDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub FtpSiteDialog_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.NameTextBox.Text = Me._selectedSite.Name
         Me.HostTextBox.Text = Me._selectedSite.Host
         ' NumericUpDown throws if Value is outside Minimum..Maximum, so a stored timeout must be

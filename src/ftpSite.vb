@@ -428,7 +428,7 @@ Public Class FtpSite
         End If
 
         If _allowInsecureCertificates Then
-            CertificateValidation.SelectedService = Me
+            CertificateValidation.SelectedSite = Me
             ServicePointManager.ServerCertificateValidationCallback = AddressOf CertificateValidation.AcceptAllCertifications
         Else
             ServicePointManager.ServerCertificateValidationCallback = Nothing

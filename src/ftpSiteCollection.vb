@@ -14,8 +14,8 @@ Public Class FtpSiteCollection
         Return bFound
     End Function
 
-    Public Sub Add(ByVal service As FtpSite)
-        List.Add(service)
+    Public Sub Add(ByVal site As FtpSite)
+        List.Add(site)
     End Sub
 
 
@@ -30,10 +30,10 @@ Public Class FtpSiteCollection
 
     End Sub
 
-    Public Overloads Sub Remove(ByVal service As FtpSite)
+    Public Overloads Sub Remove(ByVal site As FtpSite)
 
         For Each ftpSite As FtpSite In List
-            If ftpSite.Name.ToUpper() = service.Name.ToUpper() Then
+            If ftpSite.Name.ToUpper() = site.Name.ToUpper() Then
                 List.Remove(ftpSite)
                 Exit Sub
             End If

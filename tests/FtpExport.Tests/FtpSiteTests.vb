@@ -110,7 +110,7 @@ Public Class FtpSiteTests
         Dim site As New FtpSite With {.AllowInsecureCertificates = allowInsecure}
         site.AllowableCertificates.AllowAllInsecureCertificates = allowAll
         site.AllowableCertificates.AddNew(listed)
-        CertificateValidation.SelectedService = site
+        CertificateValidation.SelectedSite = site
         ' Mono's net48 has no CertificateRequest, so openssl makes the self-signed certificate.
         Dim file As String = Path.GetTempFileName()
         Dim arguments As String = "req -x509 -newkey rsa:2048 -nodes -keyout /dev/null -subj /CN=localhost/O=Test -days 1 -outform DER -out " & file
