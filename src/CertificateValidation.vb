@@ -20,14 +20,14 @@ Public Module CertificateValidation
 #End Region
 
 #Region "Public Methods"
-    Public Function AcceptAllCertifications(ByVal sender As Object, ByVal certification As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
+    Public Function ValidateServerCertificate(ByVal sender As Object, ByVal certificate As X509Certificate, ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
         Dim allow As Boolean = (sslPolicyErrors = SslPolicyErrors.None)
         If _selectedSite.AllowInsecureCertificates Then
             If _selectedSite.AllowableCertificates.AllowAllInsecureCertificates Then
                 allow = True
             Else
                 For Each cert As String In _selectedSite.AllowableCertificates.CertificateList
-                    If certification.Subject.ToUpper.Contains(cert.ToUpper) Then
+                    If certificate.Subject.ToUpper.Contains(cert.ToUpper) Then
                         allow = True
                         Exit For
                     End If

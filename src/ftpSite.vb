@@ -429,7 +429,7 @@ Public Class FtpSite
 
         If _allowInsecureCertificates Then
             CertificateValidation.SelectedSite = Me
-            ServicePointManager.ServerCertificateValidationCallback = AddressOf CertificateValidation.AcceptAllCertifications
+            ServicePointManager.ServerCertificateValidationCallback = AddressOf CertificateValidation.ValidateServerCertificate
         Else
             ServicePointManager.ServerCertificateValidationCallback = Nothing
         End If

@@ -115,7 +115,7 @@ Namespace FtpExport
             Destination = ObjectSerializer.Serialize(deserializedDestination)
 
             '-----------------------------------------------------------------------------------------------------
-            ' Add properties for the module (localServer side) to process. Each activity property should be added
+            ' Add properties for the module (server side) to process. Each activity property should be added
             ' using the code below.
             options.SetProperty(FtpSitePropertyName, Me.FtpSite)
             options.SetProperty(DestinationPropertyName, Me.Destination)
@@ -233,12 +233,12 @@ Namespace FtpExport
 
             Private Function ValidatePath(selectedSite As FtpSite, destination As FtpDestination, ByRef activityResults As ActivityResults) As Boolean
 
-                Dim deserialized As Boolean = False
+                Dim isValid As Boolean = False
                 Try
 
                     If (selectedSite.DirectoryExists(destination.FtpFolder)) Then
 
-                        deserialized = True
+                        isValid = True
 
                     Else
                         Select Case True
@@ -247,7 +247,7 @@ Namespace FtpExport
 
                                 'Create option was chosen
                                 If selectedSite.CreateDirectory(destination.FtpFolder) Then
-                                    deserialized = True
+                                    isValid = True
                                 End If
 
                             Case destination.PathOptions = ProjectEnums.PathOptionsEnum.CreateWarn
@@ -255,12 +255,12 @@ Namespace FtpExport
                                 'create warn option was chosen
                                 If selectedSite.CreateDirectory(destination.FtpFolder) Then
                                     activityResults.WarningList.Add("Export destination directory '" & destination.FtpFolder & "' was created.")
-                                    deserialized = True
+                                    isValid = True
                                 End If
 
                             Case destination.PathOptions = ProjectEnums.PathOptionsEnum.ReportError
                                 'report error option was selected
-                                deserialized = False
+                                isValid = False
 
 
                         End Select
@@ -269,10 +269,10 @@ Namespace FtpExport
 
                 Catch ex As Exception
                     activityResults.ErrorList.Add("Error in ValidatePath function. " & ex.Message)
-                    deserialized = False
+                    isValid = False
                 End Try
 
-                Return deserialized
+                Return isValid
 
             End Function
 
@@ -287,7 +287,7 @@ Namespace FtpExport
                 Return msg
             End Function
 
-            Private Sub ExportDocument(docX As LFSO90Lib.LFDocument, selectedSite As FtpSite, destination As FtpDestination, ByVal extension As String, format As DocumentProcessor90.Document_Format, exportOptions As ExportOptions, ByRef activityResults As ActivityResults)
+            Private Sub ExportDocument(document As LFSO90Lib.LFDocument, selectedSite As FtpSite, destination As FtpDestination, ByVal extension As String, format As DocumentProcessor90.Document_Format, exportOptions As ExportOptions, ByRef activityResults As ActivityResults)
                 Try
 
 
@@ -309,7 +309,7 @@ Namespace FtpExport
                             docExporter.Rotation = DocumentProcessor90.Image_Rotation_Amount.ROTATION_DEGREES_0
                     End Select
                     docExporter.Format = format
-                    docExporter.SourceDocument = docX
+                    docExporter.SourceDocument = document
 
                     destination.Filename += extension
 
@@ -326,7 +326,7 @@ Namespace FtpExport
                 End Try
             End Sub
 
-            Private Sub ExportPDF(docX As LFSO90Lib.LFDocument, selectedSite As FtpSite, destination As FtpDestination, extension As String, exportOptions As ExportOptions, ByRef activityResults As ActivityResults)
+            Private Sub ExportPDF(document As LFSO90Lib.LFDocument, selectedSite As FtpSite, destination As FtpDestination, extension As String, exportOptions As ExportOptions, ByRef activityResults As ActivityResults)
                 Try
                     Dim pdfExporter As New PdfExporter90.PdfExporter
                     Dim opts As New PdfExporter90.ExportOptions
@@ -337,16 +337,16 @@ Namespace FtpExport
                     opts.SetMetadataOptions(PdfExporter90.MetaDataOptions.PDF_METADATA_ALL)
                     pdfExporter.SetOptions(opts)
                     destination.Filename += extension
-                    selectedSite.Upload(pdfExporter.ExportPages(docX), destination.Fullname, activityResults)
+                    selectedSite.Upload(pdfExporter.ExportPages(document), destination.Fullname, activityResults)
                 Catch ex As Exception
                     activityResults.ErrorList.Add("Error in ExportPdf function. " & ex.Message)
                 End Try
             End Sub
 
-            Private Sub ExportPages(docX As LFSO90Lib.LFDocument, selectedSite As FtpSite, destination As FtpDestination, ByVal extension As String, format As DocumentProcessor90.Document_Format, exportOptions As ExportOptions, ByRef activityResults As ActivityResults)
+            Private Sub ExportPages(document As LFSO90Lib.LFDocument, selectedSite As FtpSite, destination As FtpDestination, ByVal extension As String, format As DocumentProcessor90.Document_Format, exportOptions As ExportOptions, ByRef activityResults As ActivityResults)
                 Try
 
-                    Dim docPages As LFSO90Lib.LFDocumentPages = docX.Pages
+                    Dim docPages As LFSO90Lib.LFDocumentPages = document.Pages
                     For i As Integer = 1 To docPages.Count
                         Dim docExporter As New DocumentProcessor90.DocumentExporter
                         Dim page As FtpDestination

@@ -120,7 +120,7 @@ Public Class FtpSiteTests
         End Using
         Dim certificate As New X509Certificate(file)
         IO.File.Delete(file)
-        Assert.Equal(accepted, CertificateValidation.AcceptAllCertifications(Nothing, certificate, Nothing, errors))
+        Assert.Equal(accepted, CertificateValidation.ValidateServerCertificate(Nothing, certificate, Nothing, errors))
     End Sub
 
 End Class
