@@ -50,7 +50,7 @@ Public Class FtpSiteDialog
         ' NumericUpDown throws if Value is outside Minimum..Maximum, so a stored timeout must be
         ' between 1000 and 999999 ms or loading fails.
         Me.TimeoutTextBox.Value = Me._selectedSite.Timeout
-        ' The same rule applies to the port: it must be between 1 and 10000.
+        ' The same rule applies to the port: it must be between 1 and 65535.
         Me.PortNumber.Value = Me._selectedSite.Port
         Me.UseSSLCheckBox.Checked = Me._selectedSite.UseSSL
         Me.InsecureCertsCheckBox.Checked = Me._selectedSite.AllowInsecureCertificates
@@ -159,7 +159,7 @@ Public Class FtpSiteDialog
 
 #Region " Save "
 
-    Private Function Save()
+    Private Function Save() As Boolean
 
         ' Name checks apply only to new sites; when editing, the name box is disabled.
         If Me._isNewSite Then

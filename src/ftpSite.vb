@@ -241,7 +241,7 @@ Public Class FtpSite
     ''' </summary>
     ''' <param name="data">An array of type Byte that contains the contents to be uploaded.</param>
     ''' <param name="ftpDestination">The uri to be used for the upload.</param>
-    ''' <excpetion cref="System.Net.WebException">The directory does not exist or permissions do not allow the upload.</excpetion>
+    ''' <exception cref="System.Net.WebException">The directory does not exist or permissions do not allow the upload.</exception>
     Public Sub Upload(ByVal data() As Byte, ByVal ftpDestination As String, ByRef activityResults As ActivityResults)
         Dim reqFTP As FtpWebRequest = GetRequest(ftpDestination)
         reqFTP.Method = WebRequestMethods.Ftp.UploadFile
